@@ -1,14 +1,12 @@
 #!/usr/bin/env bash
 # Starts the program with the keypad unit stand-in on /dev/ttyUSB0 and MariaDB (scripts/mariadb.sh):
-# builds the solution and the pty shim, links the unit stand-in to /dev/ttyUSB0 with socat, and runs
+# builds the solution and the pty shim (prepare.sh), links the unit stand-in to /dev/ttyUSB0 with socat, and runs
 # the program through the launcher with the shim preloaded, under xvfb-run when there is no display.
 # The program works in run/ (its SQLite file lands there). Closing it stops what this script started.
 set -euo pipefail
 top=$(cd "$(dirname "$0")/.." && pwd)
-bash "$top/scripts/mariadb.sh"
-dotnet build "$top/KeyPressTest.sln" -nologo -v q
-mkdir -p "$top/stubs/serial/bin" "${KEYPRESS_RUN_DIR:=$top/run}"
-gcc -shared -fPIC -O2 -o "$top/stubs/serial/bin/ptyshim.so" "$top/stubs/serial/ptyshim.c" -ldl
+bash "$top/scripts/prepare.sh"
+mkdir -p "${KEYPRESS_RUN_DIR:=$top/run}"
 
 unit="$top/stubs/serial/Unit/bin/Debug/net48/Unit.exe"
 # socat ends when the program closes the port; the loop links a fresh unit for the next Connect.
