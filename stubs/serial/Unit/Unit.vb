@@ -4,11 +4,11 @@
 ' one every 100 ms, that presses one key at a time and then goes quiet.
 ' Usage: mono Unit.exe [key count, 5 by default]
 Module Unit
-    ReadOnly KeyCount As Integer = 5
+    Const DefaultKeyCount As Integer = 5
     Const FramesPerKey As Integer = 8
 
     Sub Main(args As String())
-        Dim keys = If(args.Length > 0, CInt(args(0)), KeyCount)
+        Dim keys = If(args.Length > 0, CInt(args(0)), DefaultKeyCount)
         Dim input = Console.OpenStandardInput()
         Dim output = Console.OpenStandardOutput()
         Dim buffer As New List(Of Byte)
