@@ -17,5 +17,6 @@ trap 'kill -- -$loop' EXIT
 launch=(mono "$top/stubs/serial/Launcher/bin/Debug/net48/Launcher.exe"
         "$top/002_TemperatureControlKeyPressTest/src/bin/Debug/net48/TemperatureControlKeyPressTest.exe")
 [ -n "${DISPLAY:-}" ] || launch=(xvfb-run -a -s "-screen 0 1920x1080x24" "${launch[@]}")
+export FONTCONFIG_FILE="$top/stubs/fonts/fonts.conf"
 cd "$KEYPRESS_RUN_DIR"
 LD_PRELOAD="$top/stubs/serial/bin/ptyshim.so" "${launch[@]}"

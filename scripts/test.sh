@@ -4,6 +4,7 @@
 set -euo pipefail
 top=$(cd "$(dirname "$0")/.." && pwd)
 bash "$top/scripts/prepare.sh"
+export FONTCONFIG_FILE="$top/stubs/fonts/fonts.conf"
 run=(dotnet test "$top/tests/Tests.vbproj" --no-build)
 [ -n "${DISPLAY:-}" ] || run=(xvfb-run -a -s "-screen 0 1920x1080x24" "${run[@]}")
 LD_PRELOAD="$top/stubs/serial/bin/ptyshim.so" "${run[@]}"
