@@ -24,12 +24,15 @@ Public Class Form1Tests
     Public Sub GridLayoutFollowsRowsAndColumnsAndTheBoxesTakeDigitsOnly()
         Using host As New FormHost(Of Form1)
             host.Ui(Sub(f)
-                        f.Text_Row.Text = "1"
+                        f.Text_Row.Text = "2"
                         f.TextBox2.Text = "2"
                         f.Button1.PerformClick()
-                        Assert.Equal(3, f.Grid1.Rows)
+                        Assert.Equal(5, f.Grid1.Rows)
                         Assert.Equal(7, f.Grid1.Cols)
-                        Assert.Equal("KEY-2", f.Grid1.Cell(1, 4).Text)
+                        Assert.Equal({"KEY-2", "KEY-3", "KEY-4"}, {f.Grid1.Cell(1, 4).Text, f.Grid1.Cell(3, 1).Text, f.Grid1.Cell(3, 4).Text})
+                        ' Key 3's values land under the KEY-3 label.
+                        f.ParsingCommandResponse2(DataFrame(5, 4, 0, 0, 0, 0, 0, 0, 7, 8, 9), f.Grid1, f.RichTextBox1)
+                        Assert.Equal({"7", "8", "9"}, {f.Grid1.Cell(4, 1).Text, f.Grid1.Cell(4, 2).Text, f.Grid1.Cell(4, 3).Text})
                         For Each box In {f.TextBox1, f.TextBox2, f.Text_Row, f.TextBox3}
                             For Each key In {"7"c, ChrW(8), "a"c, "-"c}
                                 Dim e As New KeyPressEventArgs(key)
@@ -159,6 +162,8 @@ Public Class Form1Tests
                         f.ParsingCommandResponse(DataFrame(5, 1, 1, 2, 4), f.Grid1, f.RichTextBox1)
                         Assert.Equal({"1", "2", "4"}, {f.Grid1.Cell(2, 2).Text, f.Grid1.Cell(3, 2).Text, f.Grid1.Cell(4, 2).Text})
                         Assert.Equal({Color.OrangeRed, Color.Green, Color.OrangeRed}, {f.Grid1.Cell(2, 1).BackColor, f.Grid1.Cell(3, 2).BackColor, f.Grid1.Cell(4, 2).BackColor})
+                        f.inintGrid1(2, 2)
+                        Assert.Equal({"KEY-2", "KEY-3"}, {f.Grid1.Cell(1, 3).Text, f.Grid1.Cell(5, 1).Text})
                     End Sub)
         End Using
         Assert.Equal(0, Form1.SumAndMod({&H10, &HEF}))

@@ -85,9 +85,9 @@ Public Class Form1
         For i As Integer = 1 To r * 2
             For a As Integer = 1 To c
                 If (i - 1) Mod 2 = 0 Then
-                    ' The label number is a + 3 × the row-pair index. For example, grid row 3,
-                    ' group 2 gives KEY-5.
-                    Grid1.Cell(i, (a * 3) - 2).Text = $"KEY-{a + 3 * (i - 1) / 2}"
+                    ' The label number is a + c × the row-pair index, as ParsingCommandResponse2
+                    ' numbers the keys. For example, with 3 columns, grid row 3, group 2 gives KEY-5.
+                    Grid1.Cell(i, (a * 3) - 2).Text = $"KEY-{a + c * (i - 1) / 2}"
                     Grid1.Range(i, (a * 3) - 2, i, (a * 3)).MergeCells = True
                     Grid1.Range(i, (a * 3) - 2, i, (a * 3)).Borders(FlexCell.EdgeEnum.Outside) = FlexCell.LineStyleEnum.Solid
                     Grid1.Range(i, (a * 3) - 2, i, (a * 3)).Borders(FlexCell.EdgeEnum.Inside) = FlexCell.LineStyleEnum.Solid
@@ -138,7 +138,7 @@ Public Class Form1
         For i As Integer = 1 To r * 4
             For a As Integer = 1 To c
                 If (i - 1) Mod 4 = 0 Then
-                    Grid1.Cell(i, (a * 2) - 1).Text = $"KEY-{a + 3 * (i - 1) / 4}"
+                    Grid1.Cell(i, (a * 2) - 1).Text = $"KEY-{a + c * (i - 1) / 4}"
 
                     Grid1.Range(i, (a * 2) - 1, i, (a * 2)).MergeCells = True
                     Grid1.Range(i, (a * 2) - 1, i + 3, (a * 2)).Borders(FlexCell.EdgeEnum.Outside) = FlexCell.LineStyleEnum.Solid
@@ -267,10 +267,13 @@ Public Class Form1
 
     End Sub
     Private Sub SerialPort1_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-        ' Returns without touching listening, so the close path only waits for a handler that
-        ' started earlier.
-        If IsRead Then Exit Sub
+        ' Marks itself as listening before it checks IsRead, so the close path, which sets IsRead
+        ' and then waits on listening, either waits for this handler or makes it return.
         listening = True
+        If IsRead Then
+            listening = False
+            Exit Sub
+        End If
         Dim datalen As Integer = 0
         Dim data As Byte()
 

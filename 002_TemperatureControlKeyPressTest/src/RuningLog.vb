@@ -9,9 +9,9 @@ Public Class RuningLog
             ' that call finishes.
             If (c.InvokeRequired) Then
                 Dim d As Deleg_OutputLogsToTheControl = New Deleg_OutputLogsToTheControl(AddressOf OutputLogsToTheControl)
-                c.Invoke(d, c, config, Controltype)
+                Return c.Invoke(d, c, config, Controltype)
             Else
-                ' Type 1 needs a RichTextBox; any exception ends the call silently.
+                ' Type 1 needs a RichTextBox; any exception ends the call silently and returns False.
                 If Controltype = 1 Then
                     Dim tb As RichTextBox = c
                     ' The old length marks where the new entry starts, so colour and font apply
@@ -22,7 +22,8 @@ Public Class RuningLog
                     tb.AppendText(tempStr)
                     tb.Select(TempTextLength, tempStr.Length)
                     tb.SelectionColor = config.logstrColor
-                    tb.SelectionFont = config.logstrFont
+                    ' A text-only config has no font; the entry then keeps the box's font.
+                    If config.logstrFont IsNot Nothing Then tb.SelectionFont = config.logstrFont
                     tb.DeselectAll()
                 Else
                     ' Other controls get their text replaced, and the colour and font cover the
@@ -32,6 +33,7 @@ Public Class RuningLog
                     c.Font = config.logstrFont
                 End If
             End If
+            Return True
         Catch ex As Exception
 
         End Try
@@ -44,6 +46,8 @@ Public Class RuningLog
 End Class
 
 Public Class RuningLogConfig
+    ' One shared 8pt font for configs given text and colour, so no font is made per log line.
+    Private Shared ReadOnly DefaultLogFont As New Font("宋体", 8)
     Public logstr As String
     Public logstrColor As Color
     Public logstrFont As Font
@@ -60,7 +64,7 @@ Public Class RuningLogConfig
                 If args.Length > 2 Then
                     logstrFont = args(2)
                 Else
-                    logstrFont = New Font("宋体", 8)
+                    logstrFont = DefaultLogFont
                 End If
             Else
                 logstrColor = Color.Black
