@@ -12,7 +12,7 @@ Public Class RuningLog
             ' finish.
             If c.InvokeRequired Then
                 Dim d As Deleg_OutputLogsToTheControl = New Deleg_OutputLogsToTheControl(AddressOf OutputLogsToTheControl)
-                c.Invoke(d, New Object() {c, config, Controltype})
+                Return c.Invoke(d, New Object() {c, config, Controltype})
             Else
                 If Controltype = 1 Then
 
@@ -33,7 +33,8 @@ Public Class RuningLog
                         ' Only the new line is recolored, so earlier lines keep their own color
                         ' and font.
                         .SelectionColor = config.logstrColor
-                        .SelectionFont = config.logstrFont
+                        ' A text-only config has no font; the line then keeps the box's font.
+                        If config.logstrFont IsNot Nothing Then .SelectionFont = config.logstrFont
                         .DeselectAll()
                     End With
 
@@ -50,11 +51,12 @@ Public Class RuningLog
 
 
             End If
+            Return True
         Catch ex As Exception
 
         End Try
-        ' Always returns False; exceptions, such as a failed cast when Controltype is 1 but c is
-        ' no RichTextBox, are swallowed.
+        ' Returns False when an exception, such as a failed cast when Controltype is 1 but c is no
+        ' RichTextBox, is swallowed.
         Return False
     End Function
 
@@ -71,6 +73,8 @@ Public Class RuningLog
 End Class
 
 Public Class RuningLogConfig
+    ' One shared 8pt font for configs given text and colour, so no font is made per log line.
+    Private Shared ReadOnly DefaultLogFont As New Font("宋体", 8)
 
     Public logstr As String
     Public logstrColor As Color
@@ -90,7 +94,7 @@ Public Class RuningLogConfig
                 If args.Length > 2 Then
                     logstrFont = args(2)
                 Else
-                    logstrFont = New Font("宋体", 8)
+                    logstrFont = DefaultLogFont
                 End If
             Else
                 logstrColor = System.Drawing.Color.Black
