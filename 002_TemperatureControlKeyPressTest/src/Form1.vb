@@ -396,8 +396,7 @@ Public Class Form1
         Next
         ' checksum stays within 0–255, so the subtraction never leaves Byte range. Example: bytes
         ' 10 and EF sum to FF, giving 0. An empty array gives FF.
-        Dim validationResult As Byte = CByte(&HFF - checksum)
-        Return validationResult
+        Return CByte(&HFF - checksum)
     End Function
     Private Sub ProcessRecvData(recvData As Byte())
         Dim ri As Integer = Text_Row.Text
@@ -502,7 +501,7 @@ Public Class Form1
         If Btn_OpenPort.Text = "Disconnect" Then Btn_OpenPort.PerformClick()
         SaveMeSeting()
     End Sub
-    Public Shared Function ByteToString2(databuff As Byte()) As Object
+    Public Shared Function ByteToString2(databuff As Byte()) As String
         Dim a As String = String.Empty
         ' Each byte is written with a leading space, so 0D 0A becomes " 0D 0A".
         For i As Integer = 0 To databuff.Length - 1
@@ -542,8 +541,6 @@ Public Class Form1
 
             Dim ci As Integer = TextBox2.Text
 
-            Dim showIndex As Integer
-            Dim calcIndex As Integer
             Dim Index As Integer
             Dim part1_2H As Int16
             Dim part0_2H As Int16
@@ -553,8 +550,6 @@ Public Class Form1
             Dim keyCounts As Integer = TextBox16.Text
             For r As Integer = 1 To ri
                 For c As Integer = 1 To ci
-                    showIndex = (r * 4) - 3
-                    calcIndex = (c * 2) - 1
                     Index = (r - 1) * ci + c
                     If Index > keyCounts Then
                         Continue For
@@ -563,22 +558,19 @@ Public Class Form1
                     part1_2H <<= 8
 
                     part1_2H = part1_2H + recvData(4 + ((Index * 18) - 1) - 12)
-                    Cuss = part1_2H
-                    gTable.Cell((r * 4) - 2, c * 2).Text = Cuss
+                    gTable.Cell((r * 4) - 2, c * 2).Text = part1_2H
 
                     part0_2H = recvData(4 + ((Index * 18) - 2 - 6))
                     part0_2H <<= 8
                     part0_2H = part0_2H + recvData(4 + ((Index * 18) - 1 - 6))
-                    Cuss = part0_2H
-                    gTable.Cell((r * 4) - 1, c * 2).Text = Cuss
+                    gTable.Cell((r * 4) - 1, c * 2).Text = part0_2H
                     part2_2H = recvData(4 + ((Index * 18) - 2))
                     part2_2H <<= 8
 
                     part2_2H = part2_2H + recvData(4 + ((Index * 18) - 1))
-                    Cuss = part2_2H
 
 
-                    gTable.Cell((r * 4), c * 2).Text = Cuss
+                    gTable.Cell((r * 4), c * 2).Text = part2_2H
                     def = recvData(2)
                     def <<= 8
 
@@ -666,7 +658,6 @@ Public Class Form1
                         gTable.Cell((r * 4), c * 2 - 1).BackColor = Color.White
                     End If
                     If ReleaseCounter = 6 Then
-                        Dim CH1_Release_Difference = $"{part1_2H},{part0_2H},{part2_2H}"
                         Dim key = $"key{Index}_CH1_Release_Difference"
                         If Sqldic.ContainsKey(key) Then
                             Sqldic(key) = CStr(part1_2H)
@@ -693,9 +684,9 @@ Public Class Form1
             Next
             Dim Sqlkey = "ClosingRemarks"
             If Sqldic.ContainsKey(Sqlkey) Then
-                Sqldic(Sqlkey) = CStr(ByteToString2(recvData))
+                Sqldic(Sqlkey) = ByteToString2(recvData)
             Else
-                Sqldic.Add(Sqlkey, CStr(ByteToString2(recvData)))
+                Sqldic.Add(Sqlkey, ByteToString2(recvData))
             End If
             If ReleaseCounter > 100 Then
                 Exit Sub
@@ -714,8 +705,6 @@ Public Class Form1
 
             Dim ci As Integer = TextBox2.Text
 
-            Dim showIndex As Integer
-            Dim calcIndex As Integer
             Dim Index As Integer
             Dim part1_2H As Int16
             Dim part0_2H As Int16
@@ -728,8 +717,6 @@ Public Class Form1
             Dim SayHelloCount As Integer
             For r As Integer = 1 To ri
                 For c As Integer = 1 To ci
-                    showIndex = (r * 2) - 1
-                    calcIndex = (c * 3) - 2
                     ' Keys are numbered row by row across ci columns. Positions past keyCounts are
                     ' skipped and keep their last contents. With 2 rows, 3 columns and 5 keys, row
                     ' 2 column 3 would be key 6 and is skipped.
@@ -746,22 +733,19 @@ Public Class Form1
                     part1_2H <<= 8
 
                     part1_2H = part1_2H + recvData(4 + ((Index * 18) - 1) - 12)
-                    Cuss = part1_2H
-                    gTable.Cell((r * 2), (c * 3) - 2).Text = Cuss
+                    gTable.Cell((r * 2), (c * 3) - 2).Text = part1_2H
 
                     part0_2H = recvData(4 + ((Index * 18) - 2 - 6))
                     part0_2H <<= 8
                     part0_2H = part0_2H + recvData(4 + ((Index * 18) - 1 - 6))
-                    Cuss = part0_2H
-                    gTable.Cell((r * 2), (c * 3) - 1).Text = Cuss
+                    gTable.Cell((r * 2), (c * 3) - 1).Text = part0_2H
                     part2_2H = recvData(4 + ((Index * 18) - 2))
                     part2_2H <<= 8
 
                     part2_2H = part2_2H + recvData(4 + ((Index * 18) - 1))
-                    Cuss = part2_2H
 
 
-                    gTable.Cell((r * 2), c * 3).Text = Cuss
+                    gTable.Cell((r * 2), c * 3).Text = part2_2H
                     ' Bytes 2–3 form a big-endian mask of active keys, with bit 0 for key 1.
                     ' Example: 00 05 marks keys 1 and 3 as active.
                     def = recvData(2)
@@ -892,8 +876,6 @@ Public Class Form1
                     ' On the seventh frame after a commit, every key's current values are stored
                     ' as release readings, whether or not the key is active.
                     If ReleaseCounter = 6 Then
-                        Dim CH1_Release_Difference = $"key{Index}_Release_Difference"
-                        Dim CH1_Trigger_Difference = $"{part1_2H},{part0_2H},{part2_2H}"
                         Dim key = $"key{Index}_CH1_Release_Difference"
                         If Sqldic.ContainsKey(key) Then
                             Sqldic(key) = CStr(part1_2H)
@@ -923,9 +905,9 @@ Public Class Form1
             ' the idle count reaches 21.
             Dim Sqlkey = "ClosingRemarks"
             If Sqldic.ContainsKey(Sqlkey) Then
-                Sqldic(Sqlkey) = CStr(ByteToString2(recvData))
+                Sqldic(Sqlkey) = ByteToString2(recvData)
             Else
-                Sqldic.Add(Sqlkey, CStr(ByteToString2(recvData)))
+                Sqldic.Add(Sqlkey, ByteToString2(recvData))
             End If
             ' ReleaseCounter stops at 101, so the release capture at 6 happens once per record.
             If ReleaseCounter > 100 Then
