@@ -87,7 +87,7 @@ Public Class Form1Tests
                         Assert.Equal("4", f.Sqldic("key2_CH3_Trigger_Difference"))
                         Assert.Equal("2", f.Sqldic("key2_CH2_Release_Difference"))
                         Assert.Equal("0", f.Sqldic("key1_CH1_Release_Difference"))
-                        Assert.Equal(Form1.ByteToString2(frame), f.Sqldic("ClosingRemarks"))
+                        Assert.Equal(Form1.ByteToString(frame), f.Sqldic("ClosingRemarks"))
                     End Sub)
         End Using
     End Sub
@@ -169,9 +169,9 @@ Public Class Form1Tests
         Assert.Equal(0, Form1.SumAndMod({&H10, &HEF}))
         Assert.Equal(&HFF, Form1.SumAndMod({}))
         Assert.Equal({13, 10, 255}, Form1.HexStringToByteArray("0d 0A ff").Select(Function(b) CInt(b)))
-        Assert.Equal(" 0D 0A", Form1.ByteToString2({13, 10}))
+        Assert.Equal(" 0D 0A", Form1.ByteToString({13, 10}))
         Assert.Equal("0D 0A", Form1.ByteArrayToHexString({13, 10}))
         Assert.Equal("", Form1.ByteArrayToHexString({}))
-        Assert.Equal("0A", Form1.ByteToHex1(10))
+        Assert.Equal("0A", Form1.ByteToHex(10))
     End Sub
 End Class

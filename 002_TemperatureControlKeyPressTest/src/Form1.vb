@@ -311,7 +311,7 @@ Public Class Form1
                 ' Resetting Counter restarts the idle count: a record is committed 21 ticks after
                 ' the last frame, and the next poll goes out at 26.
                 Counter = 0
-                OutputLogsToTheControl(RichTextBox1, New RuningLogConfig($"RX:{ByteToString2(cmd)}", Color.Blue), 1)
+                OutputLogsToTheControl(RichTextBox1, New RuningLogConfig($"RX:{ByteToString(cmd)}", Color.Blue), 1)
                 If IsAgreement Then
 
                     ' In handshake mode, a frame that passes ParseReceiveData sends all later
@@ -444,7 +444,7 @@ Public Class Form1
                     End If
 
 
-                    OutputLogsToTheControl(RichTextBox1, New RuningLogConfig($"TX:{ByteToString2(data)}", Color.Green), 1)
+                    OutputLogsToTheControl(RichTextBox1, New RuningLogConfig($"TX:{ByteToString(data)}", Color.Green), 1)
                     ' Dropping unsent output first keeps requests from piling up behind an earlier
                     ' write.
                     SerialPort1.DiscardOutBuffer()
@@ -501,11 +501,11 @@ Public Class Form1
         If Btn_OpenPort.Text = "Disconnect" Then Btn_OpenPort.PerformClick()
         SaveMeSeting()
     End Sub
-    Public Shared Function ByteToString2(databuff As Byte()) As String
+    Public Shared Function ByteToString(databuff As Byte()) As String
         Dim a As String = String.Empty
         ' Each byte is written with a leading space, so 0D 0A becomes " 0D 0A".
         For i As Integer = 0 To databuff.Length - 1
-            a += $" {ByteToHex1(databuff(i)).PadLeft(2, "0"c)}"
+            a += $" {ByteToHex(databuff(i)).PadLeft(2, "0"c)}"
         Next
 
         Return a
@@ -525,7 +525,7 @@ Public Class Form1
 
         Return byteList.ToArray()
     End Function
-    Public Shared Function ByteToHex1(b As Byte) As String
+    Public Shared Function ByteToHex(b As Byte) As String
         Return b.ToString("X2")
     End Function
     ''' <summary>
@@ -542,11 +542,11 @@ Public Class Form1
             Dim ci As Integer = TextBox2.Text
 
             Dim Index As Integer
-            Dim part1_2H As Int16
-            Dim part0_2H As Int16
-            Dim part2_2H As Int16
-            Dim def As Int16
-            Dim Cuss As Int32
+            Dim ch1Value As Int16
+            Dim ch2Value As Int16
+            Dim ch3Value As Int16
+            Dim rawKeyMask As Int16
+            Dim keyMask As Int32
             Dim keyCounts As Integer = TextBox16.Text
             For r As Integer = 1 To ri
                 For c As Integer = 1 To ci
@@ -554,35 +554,35 @@ Public Class Form1
                     If Index > keyCounts Then
                         Continue For
                     End If
-                    part1_2H = recvData(4 + ((Index * 18) - 2) - 12)
-                    part1_2H <<= 8
+                    ch1Value = recvData(4 + ((Index * 18) - 2) - 12)
+                    ch1Value <<= 8
 
-                    part1_2H = part1_2H + recvData(4 + ((Index * 18) - 1) - 12)
-                    gTable.Cell((r * 4) - 2, c * 2).Text = part1_2H
+                    ch1Value = ch1Value + recvData(4 + ((Index * 18) - 1) - 12)
+                    gTable.Cell((r * 4) - 2, c * 2).Text = ch1Value
 
-                    part0_2H = recvData(4 + ((Index * 18) - 2 - 6))
-                    part0_2H <<= 8
-                    part0_2H = part0_2H + recvData(4 + ((Index * 18) - 1 - 6))
-                    gTable.Cell((r * 4) - 1, c * 2).Text = part0_2H
-                    part2_2H = recvData(4 + ((Index * 18) - 2))
-                    part2_2H <<= 8
+                    ch2Value = recvData(4 + ((Index * 18) - 2 - 6))
+                    ch2Value <<= 8
+                    ch2Value = ch2Value + recvData(4 + ((Index * 18) - 1 - 6))
+                    gTable.Cell((r * 4) - 1, c * 2).Text = ch2Value
+                    ch3Value = recvData(4 + ((Index * 18) - 2))
+                    ch3Value <<= 8
 
-                    part2_2H = part2_2H + recvData(4 + ((Index * 18) - 1))
-
-
-                    gTable.Cell((r * 4), c * 2).Text = part2_2H
-                    def = recvData(2)
-                    def <<= 8
-
-                    def = def + recvData(3)
-                    Cuss = def
+                    ch3Value = ch3Value + recvData(4 + ((Index * 18) - 1))
 
 
-                    If (Cuss >> (Index - 1)) And 1 Then
+                    gTable.Cell((r * 4), c * 2).Text = ch3Value
+                    rawKeyMask = recvData(2)
+                    rawKeyMask <<= 8
+
+                    rawKeyMask = rawKeyMask + recvData(3)
+                    keyMask = rawKeyMask
+
+
+                    If (keyMask >> (Index - 1)) And 1 Then
                         gTable.Cell((r * 4) - 3, c * 2 - 1).BackColor = Color.Green
 
 
-                        If pardic(Index).Item1 <= part1_2H AndAlso part1_2H <= pardic(Index).Item2 Then
+                        If pardic(Index).Item1 <= ch1Value AndAlso ch1Value <= pardic(Index).Item2 Then
                             gTable.Cell((r * 4) - 2, c * 2).BackColor = Color.Green
                             gTable.Cell((r * 4) - 2, c * 2 - 1).BackColor = Color.Green
                         Else
@@ -590,7 +590,7 @@ Public Class Form1
                             gTable.Cell((r * 4) - 2, c * 2 - 1).BackColor = Color.OrangeRed
                         End If
 
-                        If pardic(Index).Item1 <= part0_2H AndAlso part0_2H <= pardic(Index).Item2 Then
+                        If pardic(Index).Item1 <= ch2Value AndAlso ch2Value <= pardic(Index).Item2 Then
                             gTable.Cell((r * 4) - 1, c * 2).BackColor = Color.Green
                             gTable.Cell((r * 4) - 1, c * 2 - 1).BackColor = Color.Green
                         Else
@@ -598,7 +598,7 @@ Public Class Form1
                             gTable.Cell((r * 4) - 1, c * 2 - 1).BackColor = Color.OrangeRed
                         End If
 
-                        If pardic(Index).Item1 <= part2_2H AndAlso part2_2H <= pardic(Index).Item2 Then
+                        If pardic(Index).Item1 <= ch3Value AndAlso ch3Value <= pardic(Index).Item2 Then
                             gTable.Cell((r * 4), c * 2).BackColor = Color.Green
                             gTable.Cell((r * 4), c * 2 - 1).BackColor = Color.Green
                         Else
@@ -609,29 +609,29 @@ Public Class Form1
                         If Triggerindex = Index Then
                             setToolStripLabel2color2(Index, Color.Black, RichTextBox1, Label18)
                             If TriggerCounter = 4 Then
-                                Dim CH1_Trigger_Difference = $"{part1_2H},{part0_2H},{part2_2H}"
-                                setToolStripLabel2color2(CH1_Trigger_Difference.Replace(",", vbLf), Color.Black, RichTextBox1, Label17)
+                                Dim Trigger_Differences = $"{ch1Value},{ch2Value},{ch3Value}"
+                                setToolStripLabel2color2(Trigger_Differences.Replace(",", vbLf), Color.Black, RichTextBox1, Label17)
 
 
                                 Dim key = $"key{Index}_CH1_Trigger_Difference"
                                 If Sqldic.ContainsKey(key) Then
-                                    Sqldic(key) = CStr(part1_2H)
+                                    Sqldic(key) = CStr(ch1Value)
                                 Else
-                                    Sqldic.Add(key, CStr(part1_2H))
+                                    Sqldic.Add(key, CStr(ch1Value))
                                 End If
 
                                 key = $"key{Index}_CH2_Trigger_Difference"
                                 If Sqldic.ContainsKey(key) Then
-                                    Sqldic(key) = CStr(part0_2H)
+                                    Sqldic(key) = CStr(ch2Value)
                                 Else
-                                    Sqldic.Add(key, CStr(part0_2H))
+                                    Sqldic.Add(key, CStr(ch2Value))
                                 End If
 
                                 key = $"key{Index}_CH3_Trigger_Difference"
                                 If Sqldic.ContainsKey(key) Then
-                                    Sqldic(key) = CStr(part2_2H)
+                                    Sqldic(key) = CStr(ch3Value)
                                 Else
-                                    Sqldic.Add(key, CStr(part2_2H))
+                                    Sqldic.Add(key, CStr(ch3Value))
                                 End If
 
 
@@ -660,23 +660,23 @@ Public Class Form1
                     If ReleaseCounter = 6 Then
                         Dim key = $"key{Index}_CH1_Release_Difference"
                         If Sqldic.ContainsKey(key) Then
-                            Sqldic(key) = CStr(part1_2H)
+                            Sqldic(key) = CStr(ch1Value)
                         Else
-                            Sqldic.Add(key, CStr(part1_2H))
+                            Sqldic.Add(key, CStr(ch1Value))
                         End If
 
                         key = $"key{Index}_CH2_Release_Difference"
                         If Sqldic.ContainsKey(key) Then
-                            Sqldic(key) = CStr(part0_2H)
+                            Sqldic(key) = CStr(ch2Value)
                         Else
-                            Sqldic.Add(key, CStr(part0_2H))
+                            Sqldic.Add(key, CStr(ch2Value))
                         End If
 
                         key = $"key{Index}_CH3_Release_Difference"
                         If Sqldic.ContainsKey(key) Then
-                            Sqldic(key) = CStr(part2_2H)
+                            Sqldic(key) = CStr(ch3Value)
                         Else
-                            Sqldic.Add(key, CStr(part2_2H))
+                            Sqldic.Add(key, CStr(ch3Value))
                         End If
                     End If
                 Next
@@ -684,9 +684,9 @@ Public Class Form1
             Next
             Dim Sqlkey = "ClosingRemarks"
             If Sqldic.ContainsKey(Sqlkey) Then
-                Sqldic(Sqlkey) = ByteToString2(recvData)
+                Sqldic(Sqlkey) = ByteToString(recvData)
             Else
-                Sqldic.Add(Sqlkey, ByteToString2(recvData))
+                Sqldic.Add(Sqlkey, ByteToString(recvData))
             End If
             If ReleaseCounter > 100 Then
                 Exit Sub
@@ -706,15 +706,15 @@ Public Class Form1
             Dim ci As Integer = TextBox2.Text
 
             Dim Index As Integer
-            Dim part1_2H As Int16
-            Dim part0_2H As Int16
-            Dim part2_2H As Int16
-            Dim def As Int16
-            Dim Cuss As Int32
+            Dim ch1Value As Int16
+            Dim ch2Value As Int16
+            Dim ch3Value As Int16
+            Dim rawKeyMask As Int16
+            Dim keyMask As Int32
             Dim keyCounts As Integer = TextBox16.Text
-            Dim OutCount As Integer
-            Dim TriggerCount As Integer
-            Dim SayHelloCount As Integer
+            Dim InRangeCount As Integer
+            Dim BelowCount As Integer
+            Dim AboveCount As Integer
             For r As Integer = 1 To ri
                 For c As Integer = 1 To ci
                     ' Keys are numbered row by row across ci columns. Positions past keyCounts are
@@ -727,80 +727,80 @@ Public Class Form1
                     ' Each key owns an 18-byte block starting at 4 + (Index - 1) * 18. Its three
                     ' channels are big-endian 16-bit values at block offsets 4–5, 10–11 and 16–17.
                     ' For key 1 that is bytes 8–9, 14–15 and 20–21.
-                    part1_2H = recvData(4 + ((Index * 18) - 2) - 12)
+                    ch1Value = recvData(4 + ((Index * 18) - 2) - 12)
                     ' The values are Int16, so a high byte of 80 or more reads as negative: 80 00
                     ' gives -32768. The limit checks compare the signed value.
-                    part1_2H <<= 8
+                    ch1Value <<= 8
 
-                    part1_2H = part1_2H + recvData(4 + ((Index * 18) - 1) - 12)
-                    gTable.Cell((r * 2), (c * 3) - 2).Text = part1_2H
+                    ch1Value = ch1Value + recvData(4 + ((Index * 18) - 1) - 12)
+                    gTable.Cell((r * 2), (c * 3) - 2).Text = ch1Value
 
-                    part0_2H = recvData(4 + ((Index * 18) - 2 - 6))
-                    part0_2H <<= 8
-                    part0_2H = part0_2H + recvData(4 + ((Index * 18) - 1 - 6))
-                    gTable.Cell((r * 2), (c * 3) - 1).Text = part0_2H
-                    part2_2H = recvData(4 + ((Index * 18) - 2))
-                    part2_2H <<= 8
+                    ch2Value = recvData(4 + ((Index * 18) - 2 - 6))
+                    ch2Value <<= 8
+                    ch2Value = ch2Value + recvData(4 + ((Index * 18) - 1 - 6))
+                    gTable.Cell((r * 2), (c * 3) - 1).Text = ch2Value
+                    ch3Value = recvData(4 + ((Index * 18) - 2))
+                    ch3Value <<= 8
 
-                    part2_2H = part2_2H + recvData(4 + ((Index * 18) - 1))
+                    ch3Value = ch3Value + recvData(4 + ((Index * 18) - 1))
 
 
-                    gTable.Cell((r * 2), c * 3).Text = part2_2H
+                    gTable.Cell((r * 2), c * 3).Text = ch3Value
                     ' Bytes 2–3 form a big-endian mask of active keys, with bit 0 for key 1.
                     ' Example: 00 05 marks keys 1 and 3 as active.
-                    def = recvData(2)
-                    def <<= 8
+                    rawKeyMask = recvData(2)
+                    rawKeyMask <<= 8
 
-                    def = def + recvData(3)
-                    Cuss = def
+                    rawKeyMask = rawKeyMask + recvData(3)
+                    keyMask = rawKeyMask
 
 
-                    If (Cuss >> (Index - 1)) And 1 Then
-                        OutCount = 0
-                        TriggerCount = 0
-                        SayHelloCount = 0
+                    If (keyMask >> (Index - 1)) And 1 Then
+                        InRangeCount = 0
+                        BelowCount = 0
+                        AboveCount = 0
                         ' pardic needs an entry for every key up to keyCounts, or this lookup
                         ' throws. Button3_Click fills keys 1 to 6. The range is inclusive and
                         ' applies to all three channels of a key.
-                        If pardic(Index).Item1 <= part1_2H AndAlso part1_2H <= pardic(Index).Item2 Then
+                        If pardic(Index).Item1 <= ch1Value AndAlso ch1Value <= pardic(Index).Item2 Then
                             gTable.Cell((r * 2), c * 3 - 2).ForeColor = Color.Green
-                            OutCount += 1
+                            InRangeCount += 1
                         Else
-                            If part1_2H > pardic(Index).Item2 Then
+                            If ch1Value > pardic(Index).Item2 Then
                                 gTable.Cell((r * 2), c * 3 - 2).ForeColor = Color.OrangeRed
-                                SayHelloCount += 1
+                                AboveCount += 1
 
-                            ElseIf part1_2H < pardic(Index).Item1 Then
+                            ElseIf ch1Value < pardic(Index).Item1 Then
                                 gTable.Cell((r * 2), c * 3 - 2).ForeColor = Color.Black
-                                TriggerCount += 1
+                                BelowCount += 1
                             End If
 
                         End If
 
-                        If pardic(Index).Item1 <= part0_2H AndAlso part0_2H <= pardic(Index).Item2 Then
+                        If pardic(Index).Item1 <= ch2Value AndAlso ch2Value <= pardic(Index).Item2 Then
                             gTable.Cell((r * 2), (c * 3) - 1).ForeColor = Color.Green
-                            OutCount += 1
+                            InRangeCount += 1
                         Else
-                            If part0_2H > pardic(Index).Item2 Then
+                            If ch2Value > pardic(Index).Item2 Then
                                 gTable.Cell((r * 2), (c * 3) - 1).ForeColor = Color.OrangeRed
-                                SayHelloCount += 1
-                            ElseIf part0_2H < pardic(Index).Item1 Then
+                                AboveCount += 1
+                            ElseIf ch2Value < pardic(Index).Item1 Then
                                 gTable.Cell((r * 2), (c * 3) - 1).ForeColor = Color.Black
-                                TriggerCount += 1
+                                BelowCount += 1
                             End If
                         End If
 
-                        If pardic(Index).Item1 <= part2_2H AndAlso part2_2H <= pardic(Index).Item2 Then
+                        If pardic(Index).Item1 <= ch3Value AndAlso ch3Value <= pardic(Index).Item2 Then
                             gTable.Cell((r * 2), c * 3).ForeColor = Color.Green
-                            OutCount += 1
+                            InRangeCount += 1
                         Else
-                            If part2_2H > pardic(Index).Item2 Then
+                            If ch3Value > pardic(Index).Item2 Then
                                 gTable.Cell((r * 2), c * 3).ForeColor = Color.OrangeRed
-                                SayHelloCount += 1
+                                AboveCount += 1
 
-                            ElseIf part2_2H < pardic(Index).Item1 Then
+                            ElseIf ch3Value < pardic(Index).Item1 Then
                                 gTable.Cell((r * 2), c * 3).ForeColor = Color.Black
-                                TriggerCount += 1
+                                BelowCount += 1
                             End If
                         End If
                         ' The key label colour comes from the three channels. Two or more in range
@@ -808,11 +808,11 @@ Public Class Form1
                         ' exactly one below gives green; anything else gives white. Example: one
                         ' in range, one above and one below gives green. Two below and one in
                         ' range gives white.
-                        If OutCount >= 2 Then
+                        If InRangeCount >= 2 Then
                             gTable.Cell((r * 2) - 1, c * 3 - 2).BackColor = Color.Green
-                        ElseIf SayHelloCount >= 2 Then
+                        ElseIf AboveCount >= 2 Then
                             gTable.Cell((r * 2) - 1, c * 3 - 2).BackColor = Color.OrangeRed
-                        ElseIf 0 < TriggerCount AndAlso TriggerCount < 2 Then
+                        ElseIf 0 < BelowCount AndAlso BelowCount < 2 Then
                             gTable.Cell((r * 2) - 1, c * 3 - 2).BackColor = Color.Green
                         Else
                             gTable.Cell((r * 2) - 1, c * 3 - 2).BackColor = Color.White
@@ -822,29 +822,29 @@ Public Class Form1
                         If Triggerindex = Index Then
                             setToolStripLabel2color2(Index, Color.Black, RichTextBox1, Label18)
                             If TriggerCounter = 4 Then
-                                Dim CH1_Trigger_Difference = $"{part1_2H},{part0_2H},{part2_2H}"
-                                setToolStripLabel2color2(CH1_Trigger_Difference, Color.Black, RichTextBox1, Label17)
+                                Dim Trigger_Differences = $"{ch1Value},{ch2Value},{ch3Value}"
+                                setToolStripLabel2color2(Trigger_Differences, Color.Black, RichTextBox1, Label17)
 
 
                                 Dim key = $"key{Index}_CH1_Trigger_Difference"
                                 If Sqldic.ContainsKey(key) Then
-                                    Sqldic(key) = CStr(part1_2H)
+                                    Sqldic(key) = CStr(ch1Value)
                                 Else
-                                    Sqldic.Add(key, CStr(part1_2H))
+                                    Sqldic.Add(key, CStr(ch1Value))
                                 End If
 
                                 key = $"key{Index}_CH2_Trigger_Difference"
                                 If Sqldic.ContainsKey(key) Then
-                                    Sqldic(key) = CStr(part0_2H)
+                                    Sqldic(key) = CStr(ch2Value)
                                 Else
-                                    Sqldic.Add(key, CStr(part0_2H))
+                                    Sqldic.Add(key, CStr(ch2Value))
                                 End If
 
                                 key = $"key{Index}_CH3_Trigger_Difference"
                                 If Sqldic.ContainsKey(key) Then
-                                    Sqldic(key) = CStr(part2_2H)
+                                    Sqldic(key) = CStr(ch3Value)
                                 Else
-                                    Sqldic.Add(key, CStr(part2_2H))
+                                    Sqldic.Add(key, CStr(ch3Value))
                                 End If
 
 
@@ -878,23 +878,23 @@ Public Class Form1
                     If ReleaseCounter = 6 Then
                         Dim key = $"key{Index}_CH1_Release_Difference"
                         If Sqldic.ContainsKey(key) Then
-                            Sqldic(key) = CStr(part1_2H)
+                            Sqldic(key) = CStr(ch1Value)
                         Else
-                            Sqldic.Add(key, CStr(part1_2H))
+                            Sqldic.Add(key, CStr(ch1Value))
                         End If
 
                         key = $"key{Index}_CH2_Release_Difference"
                         If Sqldic.ContainsKey(key) Then
-                            Sqldic(key) = CStr(part0_2H)
+                            Sqldic(key) = CStr(ch2Value)
                         Else
-                            Sqldic.Add(key, CStr(part0_2H))
+                            Sqldic.Add(key, CStr(ch2Value))
                         End If
 
                         key = $"key{Index}_CH3_Release_Difference"
                         If Sqldic.ContainsKey(key) Then
-                            Sqldic(key) = CStr(part2_2H)
+                            Sqldic(key) = CStr(ch3Value)
                         Else
-                            Sqldic.Add(key, CStr(part2_2H))
+                            Sqldic.Add(key, CStr(ch3Value))
                         End If
                     End If
                 Next
@@ -905,9 +905,9 @@ Public Class Form1
             ' the idle count reaches 21.
             Dim Sqlkey = "ClosingRemarks"
             If Sqldic.ContainsKey(Sqlkey) Then
-                Sqldic(Sqlkey) = ByteToString2(recvData)
+                Sqldic(Sqlkey) = ByteToString(recvData)
             Else
-                Sqldic.Add(Sqlkey, ByteToString2(recvData))
+                Sqldic.Add(Sqlkey, ByteToString(recvData))
             End If
             ' ReleaseCounter stops at 101, so the release capture at 6 happens once per record.
             If ReleaseCounter > 100 Then
